@@ -939,6 +939,19 @@ Public Class ClsSF200
             _Haigu_Kbn = value
         End Set
     End Property
+    ''' <summary>
+    ''' Values of 配偶者区分 (Haigu_Kbn), as NenchoKeisan's spouse deduction cases number them.
+    ''' </summary>
+    Public Enum ENM_HAIGUSYA
+        HaiguUmuTokutei = 1
+        HaiguUmuRouken = 2
+        HaiguUmuIpan1 = 3
+        HaiguIpan2 = 4
+        HaiguUmuTokutei2 = 5
+        HaiguUmuRouken2 = 7
+        HaiguUmuIpan21 = 8
+        HaiguIpan21 = 9
+    End Enum
 
     ''扶養人数老人
     Private _FuyoNin_Rou As Integer
