@@ -252,7 +252,7 @@ Public Class SyoyoKeisan
             If f_intKouoHoKbn = 0 Then   '毎月
                 ' The year part × 10000 + 401 is April 1 of the year the work-report period starts
                 ' in. Rates are checked only when that day falls inside the period.
-                w_intShoriMD = f_intNippoStartYmd \ 10000 * 10000 + 401
+                w_intShoriMD = (f_intNippoStartYmd \ 10000) * 10000 + 401
                 If w_intShoriMD >= f_intNippoStartYmd AndAlso w_intShoriMD <= f_intNippoEndYmd Then
                     w_intRetCode = KysDb.GetKoyoHoken(f_clsConKyu, w_intShoriMD)
                     If w_intRetCode = KYS_RTN_ERROR Then    'データベースエラー
@@ -307,7 +307,7 @@ Public Class SyoyoKeisan
                 ' the month. Yearly mode checks rates only for an April payment.
                 Select Case (f_intSikyuYmd Mod 10000) \ 100
                     Case 4
-                        w_intShoriMD = f_intNippoStartYmd \ 10000 * 10000 + 4 * 100 + 1
+                        w_intShoriMD = (f_intNippoStartYmd \ 10000) * 10000 + 4 * 100 + 1
                     Case Else
                         GoTo E01
                 End Select
