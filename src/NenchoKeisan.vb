@@ -182,6 +182,7 @@ Public Class NenchoKeisan
                         ' Syoyo_Update. sHasuYokinKin is then the unit and must not be 0.
                         cHasuYokinYn = CkrFunc.CnvCInt(dr("端数預金処理有無"), 0)
                         sHasuYokinKin = CkrFunc.CnvCInt(dr("端数預金金額円未満"), 0)
+                        f_KyusyokuKbn = CkrFunc.CnvCInt(dr("休職者処理区分"), 0)
                     Next
                 End If
             End If
