@@ -939,6 +939,7 @@ Public Class ClsSF200
             _Haigu_Kbn = value
         End Set
     End Property
+
     ''' <summary>
     ''' Values of 配偶者区分 (Haigu_Kbn), as NenchoKeisan's spouse deduction cases number them.
     ''' </summary>

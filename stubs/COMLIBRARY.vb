@@ -57,7 +57,6 @@ Namespace COMLIBRARY
             Return Run(Function(cmd)
                            Dim dtb As New DataTable
                            Using adp As New NpgsqlDataAdapter(cmd)
-                               adp.MissingSchemaAction = MissingSchemaAction.AddWithKey
                                adp.FillSchema(dtb, SchemaType.Source)
                                If withData Then adp.Fill(dtb)
                            End Using
