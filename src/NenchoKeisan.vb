@@ -190,7 +190,7 @@ Public Class NenchoKeisan
             Update_Main()
 
         Catch ex As Exception
-
+            Throw
         End Try
 
     End Sub

@@ -130,7 +130,7 @@ Public Class NippoShukei
             '初期処理終了
 
         Catch ex As Exception
-
+            Throw
         End Try
 
     End Sub

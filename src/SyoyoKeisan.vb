@@ -162,7 +162,7 @@ Public Class SyoyoKeisan
             Update_Main()
 
         Catch ex As Exception
-
+            Throw
         End Try
 
     End Sub
@@ -2218,9 +2218,8 @@ E01:
             End If
 
         Catch ex As Exception
-            ' Any failure returns KYS_RTN_ERROR, and both premium sections then skip everything
-            ' except items 13, 18 and 21.
-            Return KYS_RTN_ERROR
+            ' A failure is thrown, so Update_Main rolls back the whole run.
+            Throw
         Finally
             '終了処理
 

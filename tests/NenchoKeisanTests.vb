@@ -105,6 +105,11 @@ Public Class NenchoKeisanTests
         Dim r = Rows("SF300", "処理月数 = 12")(0)
         Assert.Equal({31600, 400}, {r("所得税"), r("控除10")}.Select(Function(o) CInt(o)))
         Assert.Equal(2, CInt(Scalar("SELECT MIN(年調処理保留区分) FROM SF200")))
+
+        ' A fraction deposit with no unit fails the run, and the caller gets the error.
+        Exec("UPDATE SF010 SET 端数預金金額円未満 = 0")
+        Assert.Throws(Of DivideByZeroException)(Function() New NenchoKeisan(2))
+        Assert.Equal(266000, Item(1, 130, 12))
     End Sub
 
     <Fact>

@@ -96,6 +96,13 @@ Public Class NippoShukeiTests
     End Sub
 
     <Fact>
+    Public Sub UnsetProcessingMonthFailsTheConstructor()
+        PutMonth(1)
+        Con().ExecuteNonQuery("UPDATE SF001 SET 現在処理月 = NULL")
+        Assert.Throws(Of ArgumentException)(Function() New NippoShukei)
+    End Sub
+
+    <Fact>
     Public Sub FailurePartWayLeavesNothingWritten()
         PutMonth(1, 2)
         PutEmployee(1, 1)

@@ -169,6 +169,10 @@ Public Class SyoyoKeisanTests
         Run(1)
 
         Assert.Equal({6, 405000}, Items(1).Skip(9))
+        ' With no unit the run fails, and the caller gets the error.
+        Exec("UPDATE SF010 SET 端数預金金額円未満 = 0")
+        Assert.Throws(Of DivideByZeroException)(Function() New SyoyoKeisan(1))
+        Assert.Equal({6, 405000}, Items(1).Skip(9))
     End Sub
 
     <Fact>
