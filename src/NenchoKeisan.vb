@@ -449,10 +449,13 @@ Public Class NenchoKeisan
             ' stores the result.
             Select Case f_SyoriSw
                 Case 2
-                    Call Kyuyo_Update()
+                    nRtn = Kyuyo_Update()
                 Case 3
-                    Call Syoyo_Update()
+                    nRtn = Syoyo_Update()
             End Select
+            If nRtn <> KYS_RTN_NORMAL Then
+                Return nRtn
+            End If
         Next
         Return nRtn
     End Function

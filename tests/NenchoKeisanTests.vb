@@ -95,10 +95,14 @@ Public Class NenchoKeisanTests
     Public Sub Run2CarriesTheShortfallIntoThisMonthsSalary()
         PutYear(12)
         PutMarriedEmployee()
+        ' Without this month's salary row nothing is committed.
+        Dim k As New NenchoKeisan(2)
+        Assert.Equal(0, Item(1, 222))
+
         Insert("SF210", New With {.会社コード = 1, .処理月数 = 12, .社員コード = 1, .控除所得税 = 8000, .項目126 = 50000, .項目92 = 400000, .項目100 = 60000, .項目127 = 300})
         Insert("SF101", New With {.会社コード = 1, .処理月数 = 12, .項目No = 127, .賃金台帳累積No = 33})
         Exec("UPDATE SF300 SET 控除10 = 300 WHERE 処理月数 = 12")
-        Dim k As New NenchoKeisan(2)
+        k = New NenchoKeisan(2)
 
         Assert.Equal(31600, Item(1, 215))
         Assert.Equal({31600, 73600, 400, 266000}, {107, 126, 127, 130}.Select(Function(i) Item(1, i, 12)))
