@@ -712,17 +712,17 @@ Public Class NenchoKeisan
         Dim lGK As Long
 
         For Each drSF061 As DataRow In CType(dtbSF061, DataTable).Rows
-            ' The basic deduction steps down as m_wk217, the rounded pay, rises: the table value
-            ' below 24,000,000, then 320,000 and 160,000, and 0 from 25,000,000. m_wkKisoKojyo
-            ' keeps the basic amount alone for item 220, while m_wkKoujyo also collects every
-            ' amount added below.
-            If m_wk217 < 24000000 Then
+            ' The basic deduction steps down as m_wk206, the income after the employment
+            ' deduction, rises: the table value below 24,000,000, then 320,000 and 160,000, and 0
+            ' from 25,000,000. m_wkKisoKojyo keeps the basic amount alone for item 220, while
+            ' m_wkKoujyo also collects every amount added below.
+            If m_wk206 < 24000000 Then
                 m_wkKoujyo = CkrFunc.CnvCLng(drSF061("基礎控除基礎"), 0)
                 m_wkKisoKojyo = CkrFunc.CnvCLng(drSF061("基礎控除基礎"), 0)
-            ElseIf m_wk217 < 24500000 Then
+            ElseIf m_wk206 < 24500000 Then
                 m_wkKoujyo = 320000
                 m_wkKisoKojyo = 320000
-            ElseIf m_wk217 < 25000000 Then
+            ElseIf m_wk206 < 25000000 Then
                 m_wkKoujyo = 160000
                 m_wkKisoKojyo = 160000
             Else

@@ -162,10 +162,13 @@ Public Class NenchoKeisanTests
         PutEmployee(2, 11200000, 0, 0)
         PutEmployee(3, 11700000, 0, 0)
         PutEmployee(4, 12500000, 0, 0)
+        ' Pay above 24,000,000, income below it: the basic deduction follows the income.
+        Exec("UPDATE SF061 SET 年調限度額 = 30000000")
+        PutEmployee(5, 25000000, 0, 0)
         Dim k As New NenchoKeisan(1)
 
-        Assert.Equal({3566400, 9250000, 9750000, 10550000}, {1, 2, 3, 4}.Select(Function(i) Item(i, 206)))
-        Assert.Equal({480000, 470000, 460000, 450000}, {1, 2, 3, 4}.Select(Function(i) Item(i, 220)))
+        Assert.Equal({3566400, 9250000, 9750000, 10550000, 23050000}, {1, 2, 3, 4, 5}.Select(Function(i) Item(i, 206)))
+        Assert.Equal({480000, 470000, 460000, 450000, 450000}, {1, 2, 3, 4, 5}.Select(Function(i) Item(i, 220)))
     End Sub
 
     <Fact>
