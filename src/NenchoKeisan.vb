@@ -1908,12 +1908,12 @@ Public Class NenchoKeisan
 
         Try
             Dim strSQL As String
-            ' Bonus tax is looked up by f_intSyMonNo, while GetKyuZei uses f_intGMon.
+            ' Bonus tax is looked up by f_intGMon, the row Syoyo_Update replaces, as GetKyuZei does.
             strSQL = String.Format("SELECT 賞与控除所得税 FROM SF210 " &
               "WHERE 会社コード={0} " &
               "AND 処理月数 = {1} " &
               "AND 社員コード ={2}",
-                f_intCompCode, f_intSyMonNo, m_clsSF200.ShainCode)
+                f_intCompCode, f_intGMon, m_clsSF200.ShainCode)
 
             lSyoZei = CkrFunc.CnvCLng(f_clsConKyu.ExecuteScaler(strSQL), 0)
 

@@ -123,6 +123,8 @@ Public Class NenchoKeisanTests
         Insert("SF210", New With {.会社コード = 1, .処理月数 = 14, .社員コード = 1, .賞与控除所得税 = 17244, .項目170 = 94994, .賞与総支給額 = 500000, .項目171 = 6})
         Insert("SF103", New With {.会社コード = 1, .処理月数 = 14, .項目No = 171, .賃金台帳累積No = 33})
         Exec("UPDATE SF300 SET 控除10 = 6 WHERE 処理月数 = 14")
+        ' Another bonus month number: the withheld tax still comes from this month's row, which is replaced.
+        Exec("UPDATE SF001 SET 現在賞与処理月数 = 15")
         Dim k As New NenchoKeisan(3)
 
         Assert.Equal(40844, Item(1, 215))
