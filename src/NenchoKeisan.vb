@@ -1586,7 +1586,7 @@ Public Class NenchoKeisan
             f_clsConKyu.UpdateDataTable(strFindKey, dtbUpdate)
             RETURNCode = 0
         Catch exp As Exception
-            Throw exp
+            Throw
         End Try
 
         Return RETURNCode
@@ -1634,7 +1634,7 @@ Public Class NenchoKeisan
             RETURNCode = 0
         Catch exp As Exception
 
-            Throw exp
+            Throw
         End Try
 
         Return RETURNCode
@@ -1758,7 +1758,7 @@ Public Class NenchoKeisan
                 GetSyainCount = KYS_RTN_NODATA
             End If
         Catch ex As Exception
-            Throw ex
+            Throw
 
         End Try
     End Function
@@ -1809,7 +1809,7 @@ Public Class NenchoKeisan
                 SF210Read = KYS_RTN_NODATA
             End If
         Catch exp As Exception
-            Throw exp
+            Throw
         End Try
 
     End Function
@@ -1871,7 +1871,7 @@ Public Class NenchoKeisan
             End If
 
         Catch exp As Exception
-            Throw exp
+            Throw
         End Try
 
         Return KYS_RTN_NORMAL
@@ -1895,7 +1895,7 @@ Public Class NenchoKeisan
             lKyuZei = CkrFunc.CnvCLng(f_clsConKyu.ExecuteScaler(strSQL), 0)
 
         Catch exp As Exception
-            Throw exp
+            Throw
         End Try
         Return KYS_RTN_NORMAL
     End Function
@@ -1918,7 +1918,7 @@ Public Class NenchoKeisan
             lSyoZei = CkrFunc.CnvCLng(f_clsConKyu.ExecuteScaler(strSQL), 0)
 
         Catch exp As Exception
-            Throw exp
+            Throw
         End Try
         Return KYS_RTN_NORMAL
 
@@ -1940,7 +1940,7 @@ Public Class NenchoKeisan
             ' This is the m_nDaiLong slot adjusted in Kyuyo_Update; 0 skips the adjustment.
             sDaiRuiNo = CkrFunc.CnvCInt(f_clsConKyu.ExecuteScaler(strSQL), 0)
         Catch exp As Exception
-            Throw exp
+            Throw
         End Try
 
         Return KYS_RTN_NORMAL
@@ -1962,7 +1962,7 @@ Public Class NenchoKeisan
         Try
             sDaiRuiNo = CkrFunc.CnvCInt(f_clsConKyu.ExecuteScaler(strSQL), 0)
         Catch exp As Exception
-            Throw exp
+            Throw
         End Try
 
         Return KYS_RTN_NORMAL
@@ -2001,7 +2001,7 @@ Public Class NenchoKeisan
                 Next
             End If
         Catch exp As Exception
-            Throw exp
+            Throw
         End Try
 
         Return KYS_RTN_NORMAL

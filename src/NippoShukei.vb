@@ -391,7 +391,7 @@ Public Class NippoShukei
             Return KYS_RTN_NORMAL
 
         Catch ex As Exception
-            Throw (ex)
+            Throw
         End Try
 
     End Function
@@ -525,7 +525,7 @@ Public Class NippoShukei
             Return KYS_RTN_NORMAL
 
         Catch ex As Exception
-            Throw (ex)
+            Throw
         End Try
 
     End Function
@@ -541,7 +541,7 @@ Public Class NippoShukei
                 Return KYS_RTN_NODATA
             End If
         Catch ex As Exception
-            Throw (ex)
+            Throw
         End Try
 
     End Function
@@ -574,7 +574,7 @@ Public Class NippoShukei
                 Return KYS_RTN_NODATA
             End If
         Catch ex As Exception
-            Throw (ex)
+            Throw
         End Try
     End Function
 

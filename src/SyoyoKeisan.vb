@@ -613,7 +613,7 @@ E01:
             Return KYS_RTN_NODATA
 
         Catch ex As Exception
-            Throw ex
+            Throw
         Finally
             '終了処理
         End Try
@@ -755,7 +755,7 @@ E01:
             Return KYS_RTN_NORMAL
 
         Catch ex As Exception
-            Throw ex
+            Throw
         Finally
             '終了処理
         End Try
@@ -796,7 +796,7 @@ E01:
             Return KYS_RTN_NORMAL
 
         Catch ex As Exception
-            Throw ex
+            Throw
         Finally
             '終了処理
         End Try
@@ -1957,7 +1957,7 @@ E01:
             End If
 
         Catch ex As Exception
-            Throw ex
+            Throw
         Finally
 
             '終了処理
@@ -1993,7 +1993,7 @@ E01:
             Return KYS_RTN_NODATA
 
         Catch ex As Exception
-            Throw ex
+            Throw
         Finally
             '終了処理
         End Try
@@ -2047,7 +2047,7 @@ E01:
             End If
 
         Catch ex As Exception
-            Throw ex
+            Throw
         Finally
             '終了処理
         End Try
@@ -2081,7 +2081,7 @@ E01:
             End If
 
         Catch ex As Exception
-            Throw ex
+            Throw
         Finally
 
             '終了処理
@@ -2130,7 +2130,7 @@ E01:
                 Return KYS_RTN_NODATA
             End If
         Catch ex As Exception
-            Throw ex
+            Throw
         Finally
 
             '終了処理
