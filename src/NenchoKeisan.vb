@@ -150,7 +150,7 @@ Public Class NenchoKeisan
                         ' nSyoriSw 1 reads the 年度 column for the current month; any other value
                         ' reads 年度20.
                         If nSyoriSw <> 1 Then
-                            strFindKey = String.Format("年度20")
+                            strFindKey = "年度20"
                         Else
                             '(5)処理年月に該当する個人情報を生成
                             strFindKey = String.Format("年度{0}", f_intGMon)
@@ -234,7 +234,7 @@ Public Class NenchoKeisan
         Else
             ' Only this first read sets m_nGendoGk. Later SF061 reloads for other tiers leave it
             ' unchanged.
-            For Each drSF061 As DataRow In CType(dtbSF061, DataTable).Rows
+            For Each drSF061 As DataRow In dtbSF061.Rows
                 m_nGendoGk = CkrFunc.CnvCLng(drSF061("年調限度額"), 0)
             Next
         End If
@@ -269,7 +269,7 @@ Public Class NenchoKeisan
         End If
 
         '当月社員を取得
-        For Each drSF200 As DataRow In CType(dtbSF200, DataTable).Rows
+        For Each drSF200 As DataRow In dtbSF200.Rows
 
             Dim lRuikei1 As Long          '累計支給額                   
             Dim lRuikei2 As Long          '累計社会保険額
@@ -567,7 +567,7 @@ Public Class NenchoKeisan
         Dim lKaisa As Long
         Dim nHID As Integer
 
-        For Each drSF061 As DataRow In CType(dtbSF061, DataTable).Rows
+        For Each drSF061 As DataRow In dtbSF061.Rows
             '　該当する年調給与額の区分を求める
             For j As Integer = 1 To 10
                 wkItem = String.Format("年調給与額以上{0}", j)
@@ -614,7 +614,7 @@ Public Class NenchoKeisan
         Dim dRetu As Decimal
         Dim nHID As Integer
 
-        For Each drSF061 As DataRow In CType(dtbSF061, DataTable).Rows
+        For Each drSF061 As DataRow In dtbSF061.Rows
             '　該当する税率テーブルを求める
             For j As Integer = 1 To 15
                 wkItem = String.Format("給与控除以上{0}", j)
@@ -711,7 +711,7 @@ Public Class NenchoKeisan
         Dim wkItem As String
         Dim lGK As Long
 
-        For Each drSF061 As DataRow In CType(dtbSF061, DataTable).Rows
+        For Each drSF061 As DataRow In dtbSF061.Rows
             ' The basic deduction steps down as m_wk206, the income after the employment
             ' deduction, rises: the table value below 24,000,000, then 320,000 and 160,000, and 0
             ' from 25,000,000. m_wkKisoKojyo keeps the basic amount alone for item 220, while
@@ -838,7 +838,7 @@ Public Class NenchoKeisan
 
         Next
 
-        For Each drSF064 As DataRow In CType(dtbSF064, DataTable).Rows
+        For Each drSF064 As DataRow In dtbSF064.Rows
             '配偶者特別控除を求める
             m_wkHaitoku = 0
             '給与所得控除後の課税対象額が条件を満たしているか　
@@ -922,7 +922,7 @@ Public Class NenchoKeisan
 
         '生命
         '生命保険料の額を調整控除後の額に変更　２２・改修
-        For Each drSF062 As DataRow In CType(dtbSF062, DataTable).Rows
+        For Each drSF062 As DataRow In dtbSF062.Rows
             '生命保険料額が条件を満たしているか　
             If (m_nTbl(192) > 0) Then
                 '該当する料率区分を取得
@@ -1091,7 +1091,7 @@ Public Class NenchoKeisan
         '短期
         '長期
         m_wkSongai = 0
-        For Each drSF062 As DataRow In CType(dtbSF062, DataTable).Rows
+        For Each drSF062 As DataRow In dtbSF062.Rows
             If m_nTbl(194) > 0 Then
                 '該当する料率区分を取得
                 For i As Integer = 1 To 8
@@ -1212,7 +1212,7 @@ Public Class NenchoKeisan
         m_wkGenzei = 0
 
         '所得税額の計算
-        For Each drSF063 As DataRow In CType(dtbSF063, DataTable).Rows
+        For Each drSF063 As DataRow In dtbSF063.Rows
             If m_wkKazei >= 1 Then
                 For j As Integer = 1 To 20
                     wkItem = String.Format("年調税率以上{0}", j)
@@ -1568,7 +1568,7 @@ Public Class NenchoKeisan
             dtbSpace = f_clsConKyu.GetTableSchema(strFindKey, True)
             ' Only rows already present are changed and no row is added here, so an employee
             ' without a matching row gets nothing stored.
-            For Each drSF210 As DataRow In CType(dtbSpace, DataTable).Rows
+            For Each drSF210 As DataRow In dtbSpace.Rows
 
                 '項目へセット
                 For j As Integer = 3 To 224
@@ -1617,7 +1617,7 @@ Public Class NenchoKeisan
             End With
 
             dtbSpace = f_clsConKyu.GetTableSchema(sb.ToString, True)
-            For Each drSF300 As DataRow In CType(dtbSpace, DataTable).Rows
+            For Each drSF300 As DataRow In dtbSpace.Rows
                 '項目へセット
                 For j As Integer = 1 To 33
                     ' m_nDaiLong(j) maps to SF300 column j + 4, the same offset SF300Read uses.
@@ -1791,7 +1791,7 @@ Public Class NenchoKeisan
             dtbSF210 = f_clsConKyu.GetTableSchema(strFindKey, True)
             If dtbSF210.Rows.Count > 0 Then
                 f_intSF210_Flg = 1 '計算情報有り
-                For Each drSF210 As DataRow In CType(dtbSF210, DataTable).Rows
+                For Each drSF210 As DataRow In dtbSF210.Rows
                     '項目へセット 
                     For j As Integer = 1 To 224
                         ' If several rows match, the last one wins.

@@ -227,16 +227,8 @@ Public Class NippoShukei
                         iNaiNightTime = CnvCInt(drSF600("内深夜時間"), 0)   '内深夜時間
                         iHolType = CnvCInt(drSF600("休日区分"), 0)   '休日区分
 
-                        Dim iYear As Integer
-                        Dim iMonth As Integer
-                        Dim iDay As Integer
-
-                        iYear = CInt(iSagoYmd \ 10000)
-                        iMonth = CInt((iSagoYmd Mod 10000) \ 100)
-                        iDay = CInt(iSagoYmd Mod 100)
-
                         ' Example: 20240315 gives day 15, the slot used in the per-day arrays.
-                        iSagoDay = iDay
+                        iSagoDay = iSagoYmd Mod 100
 
                         '処理開始日前の場合
                         If iSagoYmd < f_intNippoStartYmd Then
@@ -350,11 +342,9 @@ Public Class NippoShukei
                 drSF210(intItemCount) = m_sKijTm(33) - m_sKyuKijyun - m_sKouKijyun
 
                 intItemCount = m_intSystemPara(3) + 2   '休日労働時間
-                Dim f_sHolTime As Integer
                 ' Holiday work time is everything done on holidays and public holidays: base,
                 ' overtime and late-night.
-                f_sHolTime = m_sKyuKijyun + m_sKyuZangyo + m_sKyuShinya + m_sKouKijyun + m_sKouZangyo + m_sKouShinya
-                drSF210(intItemCount) = f_sHolTime
+                drSF210(intItemCount) = m_sKyuKijyun + m_sKyuZangyo + m_sKyuShinya + m_sKouKijyun + m_sKouZangyo + m_sKouShinya
 
                 intItemCount = m_intSystemPara(4) + 2   '平日残業
                 drSF210(intItemCount) = m_sHeiZangyo

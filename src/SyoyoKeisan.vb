@@ -192,7 +192,7 @@ Public Class SyoyoKeisan
 
         ' Today is turned into a yyyyMMdd integer, so it compares directly with the stored payment
         ' date.
-        w_strDate = String.Format("{0}", Date.Now.ToString("yyyyMMdd"))
+        w_strDate = Date.Now.ToString("yyyyMMdd")
         w_intTekiYMD = CkrFunc.CnvCInt(w_strDate)
 
         '---------- 会社情報を読込 ----------
@@ -816,17 +816,17 @@ E01:
         ' Only items 1 to 44 are cleared. Items 45 and 46 keep their SF210 values because
         ' Zei_keisan uses item 45 as the tax-table lookup amount and Zeikin_Section uses item 46
         ' as a fixed rate.
-        w_intI = CLng(1)
+        w_intI = 1
         Do
 
             If m_para00(w_intI) <> 1 Then
                 TableSet(w_intI, 0)
-            ElseIf m_para01(w_intI, CType(m_clsSF200.KyuyoKeitai, Integer)) = 0 Then
+            ElseIf m_para01(w_intI, m_clsSF200.KyuyoKeitai) = 0 Then
                 TableSet(w_intI, 0)
             ElseIf m_para02(w_intI) = 4 OrElse m_para02(w_intI) = 5 Then
                 TableSet(w_intI, 0)
             End If
-            w_intI += CLng(1)
+            w_intI += 1
         Loop While w_intI <= 44
 
     End Sub
@@ -867,7 +867,7 @@ E01:
 
         ' Only items 1 to 12 feed the taxable amount. Items must be in use, of type 1 or 3, and
         ' not 課税区分 3.
-        For w_intI = CLng(1) To 12
+        For w_intI = 1 To 12
             If m_para00(w_intI) = 1 Then            '対象項目である
                 If m_para02(w_intI) = 1 OrElse m_para02(w_intI) = 3 Then
                     If m_para03(w_intI) <> 3 Then   '課税区分　<> 非課税なら
@@ -1128,7 +1128,7 @@ E01:
         w_intKinsy2 = 0
         w_intKei = 0
 
-        For w_intI = CLng(1) To CLng(12)
+        For w_intI = 1 To 12
             If m_para00(w_intI) = 1 Then            '対象項目である
                 If m_para02(w_intI) = 1 OrElse m_para02(w_intI) = 3 Then
                     If m_para03(w_intI) <> 3 Then   '課税区分　<> 非課税なら
@@ -1361,7 +1361,7 @@ E01:
             TableSet(20, w_intHokenGet)     '計算対象額
 
             w_intHokenGet = m_nTbl(19)
-            For w_intI = CLng(24) To CLng(35)
+            For w_intI = 24 To 35
                 If m_para00(w_intI) = 1 Then    '対象額項目である？
                     If m_para02(w_intI) = 3 Then    '項目種別控除
                         w_intHokenGet = w_intHokenGet + m_nTbl(w_intI)
@@ -1393,13 +1393,13 @@ E01:
         If w_intRet <> 0 Then
             Return w_intRet
         End If
-        w_intRet = GetSF251(m_clsSF200.ShainCode, CLng(1), m_clsSF200.SyoriMon, f_intSikyuYmd, m_Genzaigaku)
+        w_intRet = GetSF251(m_clsSF200.ShainCode, 1, m_clsSF200.SyoriMon, f_intSikyuYmd, m_Genzaigaku)
         If w_intRet = -1 Then
             Return w_intRet
         End If
         ' The total excludes this month's own row, so reruns of the same month do not count their
         ' own reduction.
-        w_intRet = GetSF251(m_clsSF200.ShainCode, CLng(0), m_clsSF200.SyoriMon, f_intSikyuYmd, m_GenzeiKei)
+        w_intRet = GetSF251(m_clsSF200.ShainCode, 0, m_clsSF200.SyoriMon, f_intSikyuYmd, m_GenzeiKei)
         If w_intRet = -1 Then
             Return w_intRet
         End If
@@ -1553,7 +1553,7 @@ E01:
 
                 '（　３４ー14　<F910> 所得税の算出（甲欄の場合）を行う。
                 '（　賞与より所得税の額を求める）
-                w_intWorkKin = CInt(m_nTbl(45)) \ 1000     '課税対象額（算出）１／１０００を返す
+                w_intWorkKin = m_nTbl(45) \ 1000     '課税対象額（算出）１／１０００を返す
 
                 ' The lookup amount is item 45 in thousands, with integer division truncating: for
                 ' example, 312,800 becomes 312. Counts up to 6 select their own threshold column,
@@ -1592,7 +1592,7 @@ E01:
 
                 '（　◆　２－７　所得税の計算（乙欄の場合）を行う。
                 '           (賞与より所得税の額を求める)
-                w_intWorkKin = CInt(m_nTbl(45)) \ 1000     '課税対象額（算出）１／１０００を返す
+                w_intWorkKin = m_nTbl(45) \ 1000     '課税対象額（算出）１／１０００を返す
                 w_int = 0
                 For Each Dr As DataRow In dtbSF066.Rows
                     ' SF066 holds up to 20 threshold/rate pairs in one row, and RecordGet loads
@@ -1620,7 +1620,7 @@ E01:
 
             Case ClsSF200.ENM_ZEIKEISAN.ZeiKotei
                 '定額の場合
-                intSyotoku = CInt(m_clsSF200.ZeiRituGaku)
+                intSyotoku = m_clsSF200.ZeiRituGaku
 
             Case Else
                 intSyotoku = 0
@@ -1916,22 +1916,22 @@ E01:
                     ' Each pay-form digit found in 給与形態 is stored as its own value, and a missing
                     ' digit is stored as 0. For example, "13" gives column 1 = 1, column 3 = 3,
                     ' and 0 for columns 2 and 4. Sf210_Clear only tests for 0.
-                    If CkrFunc.CnvCInt(strPat.IndexOf("1")) <> -1 Then
+                    If strPat.IndexOf("1") <> -1 Then
                         m_para01(w_intI - 134, 1) = 1
                     Else
                         m_para01(w_intI - 134, 1) = 0
                     End If
-                    If CkrFunc.CnvCInt(strPat.IndexOf("2")) <> -1 Then
+                    If strPat.IndexOf("2") <> -1 Then
                         m_para01(w_intI - 134, 2) = 2
                     Else
                         m_para01(w_intI - 134, 2) = 0
                     End If
-                    If CkrFunc.CnvCInt(strPat.IndexOf("3")) <> -1 Then
+                    If strPat.IndexOf("3") <> -1 Then
                         m_para01(w_intI - 134, 3) = 3
                     Else
                         m_para01(w_intI - 134, 3) = 0
                     End If
-                    If CkrFunc.CnvCInt(strPat.IndexOf("4")) <> -1 Then
+                    If strPat.IndexOf("4") <> -1 Then
                         m_para01(w_intI - 134, 4) = 4
                     Else
                         m_para01(w_intI - 134, 4) = 0
@@ -2114,7 +2114,7 @@ E01:
                 f_intSF210_Flg = 1
 
                 For Each Dr As DataRow In dtbSF210.Rows
-                    For w_intSyoNo = CLng(135) To CLng(180)
+                    For w_intSyoNo = 135 To 180
                         ' Reads by column position with the same layout SF210_Update writes: item
                         ' No + 2 is the column ordinal and item No − 134 is the slot. For example,
                         ' item 135 is column 137 and goes to m_nTbl(1).
@@ -2124,7 +2124,7 @@ E01:
 
                 Return KYS_RTN_NORMAL
             Else
-                For w_intSyoNo = CLng(135) To CLng(180)
+                For w_intSyoNo = 135 To 180
                     m_nTbl(w_intSyoNo - 134) = 0
                 Next
                 Return KYS_RTN_NODATA
