@@ -118,7 +118,7 @@ Public Class NenchoKeisan
             f_clsConKyu = New COMLIBRARY.DataConnection(CKRBASELIBRARY.CKRConnectionInfo.ConnectionStringKyu)
             f_clsConCom = New COMLIBRARY.DataConnection(CKRBASELIBRARY.CKRConnectionInfo.ConnectionStringCom)
             '給料戻しは会社は１つ
-            If KysDb.GetKyuyoCtl(f_clsConKyu) <> 0 Then
+            If KysDb.GetKyuyoCtl(f_clsConKyu) <> KYS_RTN_NORMAL Then
                 'エラーメッセージ情報を表示する
                 CkrMessage.ShowInfomation("給与コントロールが登録されていません。")
                 ' Returning here skips Update_Main, so nothing is calculated.
@@ -136,7 +136,7 @@ Public Class NenchoKeisan
             End If
 
             '会社別処理年月テーブルの読込み
-            If KysDb.GetShoriTsuki(f_clsConKyu, f_intCompCode) <> 0 Then
+            If KysDb.GetShoriTsuki(f_clsConKyu, f_intCompCode) <> KYS_RTN_NORMAL Then
                 'エラーメッセージ情報を表示する
                 CkrMessage.ShowInfomation("会社別処理年月テーブルが正しく登録されていません。")
                 Return
@@ -169,7 +169,7 @@ Public Class NenchoKeisan
 
             ' sGMon is fixed at 20. It keys SF061 to SF064, SF200, the SF210 result row and 対象年度
             ' in SF300, while f_intGMon keys the current month's rows.
-            If KysDb.GetKaishaInfo(f_clsConKyu, f_intCompCode, sGMon) <> 0 Then
+            If KysDb.GetKaishaInfo(f_clsConKyu, f_intCompCode, sGMon) <> KYS_RTN_NORMAL Then
                 Return
             Else
                 If KysDb.dtbSF010.Rows.Count > 0 Then
@@ -206,7 +206,7 @@ Public Class NenchoKeisan
             Call KysDb.UpdateNenchoKbn(f_clsConKyu, f_SyoriSw)
             ' The commit happens only on a normal return. Any other code leaves the work
             ' uncommitted when the connection closes, and an exception rolls back and is rethrown.
-            If Keisan_Section() = WELDELIX.NenchoKeisan.KYS_RTN_NORMAL Then
+            If Keisan_Section() = KYS_RTN_NORMAL Then
                 f_clsConKyu.CommitTransaction()
             End If
 
@@ -282,7 +282,7 @@ Public Class NenchoKeisan
             '処理月の給与帳票据置情報をセット
             m_clsSF200.SetValue(drSF200)
             '前月迄(20)の計算情報のを取得
-            nRtn = SF210Read(KYS_RTN_NORMAL)
+            nRtn = SF210Read(0)
             ' An employee in SF200 without an SF210 row at 処理月数 20 ends the whole run with NODATA,
             ' and Update_Main then does not commit.
             If nRtn <> KYS_RTN_NORMAL Then
@@ -519,35 +519,35 @@ Public Class NenchoKeisan
     ''' </summary>
     ''' <returns></returns>
     Public Shared Function Fuyou_Ninzu() As Integer
-        ' This counts the flags equal to 1 among FuyoUmu_Kbn2 to Kbn10, so 0 to 9 people, each
-        ' taken at 基礎控除扶養者一般 in Keisan_Sub3.
+        ' This counts the flags equal to FuyoUmuFuyo among FuyoUmu_Kbn2 to Kbn10, so 0 to 9
+        ' people, each taken at 基礎控除扶養者一般 in Keisan_Sub3.
         Fuyou_Ninzu = 0
         '扶養人数加算(特殊月あり)
-        If m_clsSF200.FuyoUmu_Kbn2 = 1 Then
+        If m_clsSF200.FuyoUmu_Kbn2 = ClsSF200.ENM_FUYOUMUKBN.FuyoUmuFuyo Then
             Fuyou_Ninzu = Fuyou_Ninzu + 1
         End If
-        If m_clsSF200.FuyoUmu_Kbn3 = 1 Then
+        If m_clsSF200.FuyoUmu_Kbn3 = ClsSF200.ENM_FUYOUMUKBN.FuyoUmuFuyo Then
             Fuyou_Ninzu = Fuyou_Ninzu + 1
         End If
-        If m_clsSF200.FuyoUmu_Kbn4 = 1 Then
+        If m_clsSF200.FuyoUmu_Kbn4 = ClsSF200.ENM_FUYOUMUKBN.FuyoUmuFuyo Then
             Fuyou_Ninzu = Fuyou_Ninzu + 1
         End If
-        If m_clsSF200.FuyoUmu_Kbn5 = 1 Then
+        If m_clsSF200.FuyoUmu_Kbn5 = ClsSF200.ENM_FUYOUMUKBN.FuyoUmuFuyo Then
             Fuyou_Ninzu = Fuyou_Ninzu + 1
         End If
-        If m_clsSF200.FuyoUmu_Kbn6 = 1 Then
+        If m_clsSF200.FuyoUmu_Kbn6 = ClsSF200.ENM_FUYOUMUKBN.FuyoUmuFuyo Then
             Fuyou_Ninzu = Fuyou_Ninzu + 1
         End If
-        If m_clsSF200.FuyoUmu_Kbn7 = 1 Then
+        If m_clsSF200.FuyoUmu_Kbn7 = ClsSF200.ENM_FUYOUMUKBN.FuyoUmuFuyo Then
             Fuyou_Ninzu = Fuyou_Ninzu + 1
         End If
-        If m_clsSF200.FuyoUmu_Kbn8 = 1 Then
+        If m_clsSF200.FuyoUmu_Kbn8 = ClsSF200.ENM_FUYOUMUKBN.FuyoUmuFuyo Then
             Fuyou_Ninzu = Fuyou_Ninzu + 1
         End If
-        If m_clsSF200.FuyoUmu_Kbn9 = 1 Then
+        If m_clsSF200.FuyoUmu_Kbn9 = ClsSF200.ENM_FUYOUMUKBN.FuyoUmuFuyo Then
             Fuyou_Ninzu = Fuyou_Ninzu + 1
         End If
-        If m_clsSF200.FuyoUmu_Kbn10 = 1 Then
+        If m_clsSF200.FuyoUmu_Kbn10 = ClsSF200.ENM_FUYOUMUKBN.FuyoUmuFuyo Then
             Fuyou_Ninzu = Fuyou_Ninzu + 1
         End If
 
@@ -635,31 +635,31 @@ Public Class NenchoKeisan
             lAmount = 0
             ' lAmount only flags whether any of FuyoUmu_Kbn2 to Kbn10 is 4. It is one of the
             ' conditions for the income adjustment deduction below.
-            If m_clsSF200.FuyoUmu_Kbn2 = 4 Then
+            If m_clsSF200.FuyoUmu_Kbn2 = ClsSF200.ENM_FUYOUMUKBN.FuyoUmuNensyo Then
                 lAmount = 1
             End If
-            If m_clsSF200.FuyoUmu_Kbn3 = 4 Then
+            If m_clsSF200.FuyoUmu_Kbn3 = ClsSF200.ENM_FUYOUMUKBN.FuyoUmuNensyo Then
                 lAmount = 1
             End If
-            If m_clsSF200.FuyoUmu_Kbn4 = 4 Then
+            If m_clsSF200.FuyoUmu_Kbn4 = ClsSF200.ENM_FUYOUMUKBN.FuyoUmuNensyo Then
                 lAmount = 1
             End If
-            If m_clsSF200.FuyoUmu_Kbn5 = 4 Then
+            If m_clsSF200.FuyoUmu_Kbn5 = ClsSF200.ENM_FUYOUMUKBN.FuyoUmuNensyo Then
                 lAmount = 1
             End If
-            If m_clsSF200.FuyoUmu_Kbn6 = 4 Then
+            If m_clsSF200.FuyoUmu_Kbn6 = ClsSF200.ENM_FUYOUMUKBN.FuyoUmuNensyo Then
                 lAmount = 1
             End If
-            If m_clsSF200.FuyoUmu_Kbn7 = 4 Then
+            If m_clsSF200.FuyoUmu_Kbn7 = ClsSF200.ENM_FUYOUMUKBN.FuyoUmuNensyo Then
                 lAmount = 1
             End If
-            If m_clsSF200.FuyoUmu_Kbn8 = 4 Then
+            If m_clsSF200.FuyoUmu_Kbn8 = ClsSF200.ENM_FUYOUMUKBN.FuyoUmuNensyo Then
                 lAmount = 1
             End If
-            If m_clsSF200.FuyoUmu_Kbn9 = 4 Then
+            If m_clsSF200.FuyoUmu_Kbn9 = ClsSF200.ENM_FUYOUMUKBN.FuyoUmuNensyo Then
                 lAmount = 1
             End If
-            If m_clsSF200.FuyoUmu_Kbn10 = 4 Then
+            If m_clsSF200.FuyoUmu_Kbn10 = ClsSF200.ENM_FUYOUMUKBN.FuyoUmuNensyo Then
                 lAmount = 1
             End If
 
@@ -1537,7 +1537,7 @@ Public Class NenchoKeisan
     ''' <summary>
     ''' SF210更新
     ''' </summary>
-    Public Shared Function SF210_Update(Optional intKbn As Integer = KYS_RTN_NORMAL) As Integer
+    Public Shared Function SF210_Update(Optional intKbn As Integer = 0) As Integer
 
         f_intSF210_Flg = 0
 
@@ -1584,7 +1584,7 @@ Public Class NenchoKeisan
             dtbUpdate.Merge(dtbSpace, False, MissingSchemaAction.Ignore)
             'データ更新
             f_clsConKyu.UpdateDataTable(strFindKey, dtbUpdate)
-            RETURNCode = 0
+            RETURNCode = KYS_RTN_NORMAL
         Catch exp As Exception
             Throw
         End Try
@@ -1631,7 +1631,7 @@ Public Class NenchoKeisan
             dtbUpdate.Merge(dtbSpace, False, MissingSchemaAction.Ignore)
             'データ更新
             f_clsConKyu.UpdateDataTable(sb.ToString, dtbUpdate)
-            RETURNCode = 0
+            RETURNCode = KYS_RTN_NORMAL
         Catch exp As Exception
 
             Throw
@@ -1765,7 +1765,7 @@ Public Class NenchoKeisan
     ''' <summary>
     ''' SF210読込み
     ''' </summary>
-    Public Shared Function SF210Read(Optional intKbn As Integer = KYS_RTN_NORMAL) As Integer
+    Public Shared Function SF210Read(Optional intKbn As Integer = 0) As Integer
 
         f_intSF210_Flg = 0
 

@@ -196,7 +196,7 @@ Public Class SyoyoKeisan
         w_intTekiYMD = CkrFunc.CnvCInt(w_strDate)
 
         '---------- 会社情報を読込 ----------
-        If KysDb.GetKaishaInfo(f_clsConKyu, f_intCompCode, f_intGMon) <> 0 Then
+        If KysDb.GetKaishaInfo(f_clsConKyu, f_intCompCode, f_intGMon) <> KYS_RTN_NORMAL Then
             Return KYS_RTN_ERROR
         Else
             '---------- 該当レコードを退避	----------
@@ -1390,17 +1390,17 @@ E01:
         w_intRet = GetSF250(m_clsSF200.ShainCode, m_TaisyoNin, m_TaisyoGaku)
         ' With no SF250 row, the SF251 totals are not read, and m_TaisyoGaku stays 0, so no
         ' reduction applies.
-        If w_intRet <> 0 Then
+        If w_intRet <> KYS_RTN_NORMAL Then
             Return w_intRet
         End If
         w_intRet = GetSF251(m_clsSF200.ShainCode, 1, m_clsSF200.SyoriMon, f_intSikyuYmd, m_Genzaigaku)
-        If w_intRet = -1 Then
+        If w_intRet = KYS_RTN_ERROR Then
             Return w_intRet
         End If
         ' The total excludes this month's own row, so reruns of the same month do not count their
         ' own reduction.
         w_intRet = GetSF251(m_clsSF200.ShainCode, 0, m_clsSF200.SyoriMon, f_intSikyuYmd, m_GenzeiKei)
-        If w_intRet = -1 Then
+        If w_intRet = KYS_RTN_ERROR Then
             Return w_intRet
         End If
 
@@ -1453,7 +1453,7 @@ E01:
             ' recorded as reduction and none is withheld. Example: target 60,000, earlier 45,000
             ' and tax 10,000 record 10,000 and withhold 0.
             If (m_GenzeiKei + w_intSyotoku) <= m_TaisyoGaku Then
-                If UpdateSF251(m_clsSF200.ShainCode, m_clsSF200.SyoriMon, f_intSikyuYmd, m_TaisyoNin, m_TaisyoGaku, w_intSyotoku) <> -1 Then
+                If UpdateSF251(m_clsSF200.ShainCode, m_clsSF200.SyoriMon, f_intSikyuYmd, m_TaisyoNin, m_TaisyoGaku, w_intSyotoku) <> KYS_RTN_ERROR Then
                     w_intSyotoku = 0
                 End If
             Else
@@ -1461,7 +1461,7 @@ E01:
                 ' Example: target 60,000, earlier 45,000 and tax 20,000 record 15,000 and withhold
                 ' 5,000.
                 w_intSyoyoKin = m_TaisyoGaku - m_GenzeiKei
-                If UpdateSF251(m_clsSF200.ShainCode, m_clsSF200.SyoriMon, f_intSikyuYmd, m_TaisyoNin, m_TaisyoGaku, w_intSyoyoKin) <> -1 Then
+                If UpdateSF251(m_clsSF200.ShainCode, m_clsSF200.SyoriMon, f_intSikyuYmd, m_TaisyoNin, m_TaisyoGaku, w_intSyoyoKin) <> KYS_RTN_ERROR Then
                     w_intSyoyoKin = w_intSyotoku - (m_TaisyoGaku - m_GenzeiKei)
                     w_intSyotoku = w_intSyoyoKin
                 End If
@@ -1615,7 +1615,7 @@ E01:
             ' instead taken as the tax amount itself.
             Case ClsSF200.ENM_ZEIKEISAN.ZeiRitu
                 '指定率で算出
-                w_intSyoyoZei = CkrFunc.CnvCDec(m_nTbl(20)) * CkrFunc.CnvCDec(m_clsSF200.ZeiRituGaku) / 100000D
+                w_intSyoyoZei = CkrFunc.CnvCDec(m_nTbl(20)) * CkrFunc.CnvCDec(m_clsSF200.ZeiRituGaku) / KYS_SYOUYO
                 intSyotoku = CkrFunc.CnvCInt(Math.Floor(w_intSyoyoZei), 0)
 
             Case ClsSF200.ENM_ZEIKEISAN.ZeiKotei
@@ -1641,15 +1641,15 @@ E01:
 
         intNinzu = 0
 
-        If m_clsSF200.FuyoUmu_Kbn2 = 1 Then intNinzu += 1
-        If m_clsSF200.FuyoUmu_Kbn3 = 1 Then intNinzu += 1
-        If m_clsSF200.FuyoUmu_Kbn4 = 1 Then intNinzu += 1
-        If m_clsSF200.FuyoUmu_Kbn5 = 1 Then intNinzu += 1
-        If m_clsSF200.FuyoUmu_Kbn6 = 1 Then intNinzu += 1
-        If m_clsSF200.FuyoUmu_Kbn7 = 1 Then intNinzu += 1
-        If m_clsSF200.FuyoUmu_Kbn8 = 1 Then intNinzu += 1
-        If m_clsSF200.FuyoUmu_Kbn9 = 1 Then intNinzu += 1
-        If m_clsSF200.FuyoUmu_Kbn10 = 1 Then intNinzu += 1
+        If m_clsSF200.FuyoUmu_Kbn2 = ClsSF200.ENM_FUYOUMUKBN.FuyoUmuFuyo Then intNinzu += 1
+        If m_clsSF200.FuyoUmu_Kbn3 = ClsSF200.ENM_FUYOUMUKBN.FuyoUmuFuyo Then intNinzu += 1
+        If m_clsSF200.FuyoUmu_Kbn4 = ClsSF200.ENM_FUYOUMUKBN.FuyoUmuFuyo Then intNinzu += 1
+        If m_clsSF200.FuyoUmu_Kbn5 = ClsSF200.ENM_FUYOUMUKBN.FuyoUmuFuyo Then intNinzu += 1
+        If m_clsSF200.FuyoUmu_Kbn6 = ClsSF200.ENM_FUYOUMUKBN.FuyoUmuFuyo Then intNinzu += 1
+        If m_clsSF200.FuyoUmu_Kbn7 = ClsSF200.ENM_FUYOUMUKBN.FuyoUmuFuyo Then intNinzu += 1
+        If m_clsSF200.FuyoUmu_Kbn8 = ClsSF200.ENM_FUYOUMUKBN.FuyoUmuFuyo Then intNinzu += 1
+        If m_clsSF200.FuyoUmu_Kbn9 = ClsSF200.ENM_FUYOUMUKBN.FuyoUmuFuyo Then intNinzu += 1
+        If m_clsSF200.FuyoUmu_Kbn10 = ClsSF200.ENM_FUYOUMUKBN.FuyoUmuFuyo Then intNinzu += 1
         If m_clsSF200.Shogai_Kbn <> ClsSF200.ENM_SHOGAISYA.ShogaiNo Then
             intNinzu += 1
         End If
@@ -1799,7 +1799,7 @@ E01:
 
         f_clsConKyu.ExecuteNonQuery(w_strSQL)
 
-        Return 0
+        Return KYS_RTN_NORMAL
 
     End Function
 
@@ -1820,7 +1820,7 @@ E01:
         ' Rows for the month are deleted for every employee, with no company condition.
         f_clsConKyu.ExecuteNonQuery(w_strSQL)
 
-        Return 0
+        Return KYS_RTN_NORMAL
 
     End Function
 
@@ -1839,9 +1839,9 @@ E01:
         '読み込む税額表を判断する。
 
         w_intRet = RecordChk(0)
-        If w_intRet = -1 Then    'データベースエラー
+        If w_intRet = KYS_RTN_ERROR Then    'データベースエラー
             Return KYS_RTN_ERROR
-        ElseIf w_intRet = 0 Then
+        ElseIf w_intRet = KYS_RTN_NORMAL Then
             ' When a second set of records (numbered 1000 and up) exists and the payment date is
             ' on or after f_intGetgakuYmd, set 1 is read. Otherwise set 0 is read. With no second
             ' set, set 0 is always read.
@@ -1866,9 +1866,9 @@ E01:
         ' f_intFlgNo is set again before each RecordGet because RecordGet reads it to pick which
         ' record range to load.
         w_intRet = RecordChk(1)
-        If w_intRet = -1 Then    'データベースエラー
+        If w_intRet = KYS_RTN_ERROR Then    'データベースエラー
             Return KYS_RTN_ERROR
-        ElseIf w_intRet = 0 Then
+        ElseIf w_intRet = KYS_RTN_NORMAL Then
             If f_intSikyuYmd < f_intGetgakuYmd Then
                 f_intFlgNo = 0
             Else
