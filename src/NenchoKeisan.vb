@@ -609,7 +609,7 @@ Public Class NenchoKeisan
     Public Shared Sub Keisan_Sub2()
         Dim lGK As Long
         Dim wkItem As String
-        Dim lAmount As Long
+        Dim lNensyoFlg As Long
         Dim sID As Long
         Dim dRetu As Decimal
         Dim nHID As Integer
@@ -632,35 +632,35 @@ Public Class NenchoKeisan
             Next
 
             ' 控除額を求める
-            lAmount = 0
-            ' lAmount only flags whether any of FuyoUmu_Kbn2 to Kbn10 is 4. It is one of the
-            ' conditions for the income adjustment deduction below.
+            lNensyoFlg = 0
+            ' lNensyoFlg is 1 when any of FuyoUmu_Kbn2 to Kbn10 is FuyoUmuNensyo. It is one of
+            ' the conditions for the income adjustment deduction below.
             If m_clsSF200.FuyoUmu_Kbn2 = ClsSF200.ENM_FUYOUMUKBN.FuyoUmuNensyo Then
-                lAmount = 1
+                lNensyoFlg = 1
             End If
             If m_clsSF200.FuyoUmu_Kbn3 = ClsSF200.ENM_FUYOUMUKBN.FuyoUmuNensyo Then
-                lAmount = 1
+                lNensyoFlg = 1
             End If
             If m_clsSF200.FuyoUmu_Kbn4 = ClsSF200.ENM_FUYOUMUKBN.FuyoUmuNensyo Then
-                lAmount = 1
+                lNensyoFlg = 1
             End If
             If m_clsSF200.FuyoUmu_Kbn5 = ClsSF200.ENM_FUYOUMUKBN.FuyoUmuNensyo Then
-                lAmount = 1
+                lNensyoFlg = 1
             End If
             If m_clsSF200.FuyoUmu_Kbn6 = ClsSF200.ENM_FUYOUMUKBN.FuyoUmuNensyo Then
-                lAmount = 1
+                lNensyoFlg = 1
             End If
             If m_clsSF200.FuyoUmu_Kbn7 = ClsSF200.ENM_FUYOUMUKBN.FuyoUmuNensyo Then
-                lAmount = 1
+                lNensyoFlg = 1
             End If
             If m_clsSF200.FuyoUmu_Kbn8 = ClsSF200.ENM_FUYOUMUKBN.FuyoUmuNensyo Then
-                lAmount = 1
+                lNensyoFlg = 1
             End If
             If m_clsSF200.FuyoUmu_Kbn9 = ClsSF200.ENM_FUYOUMUKBN.FuyoUmuNensyo Then
-                lAmount = 1
+                lNensyoFlg = 1
             End If
             If m_clsSF200.FuyoUmu_Kbn10 = ClsSF200.ENM_FUYOUMUKBN.FuyoUmuNensyo Then
-                lAmount = 1
+                lNensyoFlg = 1
             End If
 
             m_wk221 = 0
@@ -680,7 +680,7 @@ Public Class NenchoKeisan
                     (m_clsSF200.Haigu_Kbn = 4 OrElse m_clsSF200.Haigu_Kbn = 5 OrElse
                     m_clsSF200.Haigu_Kbn = 7 OrElse m_clsSF200.Haigu_Kbn = 8) OrElse
                     (m_clsSF200.ChoseiKojo_Kbn = ClsSF200.ENM_CHOSEIKOJO.ChoseiKojyoYes) OrElse
-                    lAmount = 1 Then
+                    lNensyoFlg = 1 Then
 
                         ' The income adjustment deduction applies only above 8,500,000: it is 10%
                         ' of the excess, and 150,000 above 10,000,000. Example: 9,200,000 gives
@@ -1347,9 +1347,9 @@ Public Class NenchoKeisan
 
 
         Dim wkHasuYokin As Long
-        Dim Kamou_Genzei31 As Long
+        Dim lJituSikyu As Long
         Dim lHasuYokin As Long
-        Dim lWorkItem As Long
+        Dim lZenHasuYokin As Long
 
         '処理月の内容を取得
         Kyuyo_Update = SF210Read(1)
@@ -1369,23 +1369,23 @@ Public Class NenchoKeisan
 
         ' Net pay is 92 minus 100 minus 126, taken after the shortfall has been put into 126, so a
         ' refund raises it.
-        Kamou_Genzei31 = m_nTbl(92) - m_nTbl(100) - m_nTbl(126)
+        lJituSikyu = m_nTbl(92) - m_nTbl(100) - m_nTbl(126)
 
         'Add 2017.01.19　端数預金処理後の上書き対応
-        lWorkItem = m_nTbl(127)
+        lZenHasuYokin = m_nTbl(127)
         m_nTbl(127) = 0
 
         '実支給額
-        m_nTbl(130) = Kamou_Genzei31
+        m_nTbl(130) = lJituSikyu
         If cHasuYokinYn = 2 Then
-            If Kamou_Genzei31 > 0 Then
+            If lJituSikyu > 0 Then
                 If m_clsSF200.HasuYokin = ClsSF200.ENM_HASU_YOKIN.HasuYokinYes Then
                     ' Example with a unit of 1,000: net 253,456 puts 456 in 127 and pays 253,000
                     ' in 130.
                     If m_clsSF200.KyuSikyu = ClsSF200.ENM_KYUYO_SIKYU.KyuGen Then
                         '企画単体Ver　端数金額対応済み
-                        lHasuYokin = Kamou_Genzei31 Mod sHasuYokinKin
-                        wkHasuYokin = CkrFunc.CnvCLng(Math.Floor(CkrFunc.CnvCDec(Kamou_Genzei31 / sHasuYokinKin, 0)), 0)
+                        lHasuYokin = lJituSikyu Mod sHasuYokinKin
+                        wkHasuYokin = CkrFunc.CnvCLng(Math.Floor(CkrFunc.CnvCDec(lJituSikyu / sHasuYokinKin, 0)), 0)
                         wkHasuYokin = wkHasuYokin * sHasuYokinKin
                         m_nTbl(127) = lHasuYokin
                         '実支給額
@@ -1417,12 +1417,12 @@ Public Class NenchoKeisan
                     '累計情報　処理追加　0124追加　Start
                     If sDaiRuiNo <> 0 Then
                         If cHasuYokinYn = 2 Then
-                            If Kamou_Genzei31 > 0 Then
+                            If lJituSikyu > 0 Then
                                 If m_clsSF200.HasuYokin = ClsSF200.ENM_HASU_YOKIN.HasuYokinYes Then
                                     If m_clsSF200.KyuSikyu = ClsSF200.ENM_KYUYO_SIKYU.KyuGen Then
                                         ' The ledger slot named by SF101 item 127 swaps the
                                         ' earlier fraction deposit for the new one.
-                                        m_nDaiLong(sDaiRuiNo) = m_nDaiLong(sDaiRuiNo) - lWorkItem + lHasuYokin
+                                        m_nDaiLong(sDaiRuiNo) = m_nDaiLong(sDaiRuiNo) - lZenHasuYokin + lHasuYokin
                                     End If
                                 End If
                             End If
@@ -1448,9 +1448,9 @@ Public Class NenchoKeisan
     Public Shared Function Syoyo_Update() As Integer
 
         Dim wkHasu As Long
-        Dim Kamou_Genzei164 As Long
+        Dim lJituSikyu As Long
         Dim lHasuYokin As Long
-        Dim lWorkItem As Long
+        Dim lZenHasuYokin As Long
 
         '処理月の内容を取得
         Syoyo_Update = SF210Read(1)
@@ -1467,21 +1467,21 @@ Public Class NenchoKeisan
         '前月迄(165)を加算する
         m_nTbl(170) = m_nTbl(170) + m_nTbl(158)
 
-        Kamou_Genzei164 = m_nTbl(147) - m_nTbl(170)
+        lJituSikyu = m_nTbl(147) - m_nTbl(170)
 
         'Add 2017.01.19　端数預金処理後の上書き対応
-        lWorkItem = m_nTbl(171)
+        lZenHasuYokin = m_nTbl(171)
         m_nTbl(171) = 0
 
         '実支給額
-        m_nTbl(174) = Kamou_Genzei164
+        m_nTbl(174) = lJituSikyu
         If cHasuYokinYn = 2 Then
-            If Kamou_Genzei164 > 0 Then
+            If lJituSikyu > 0 Then
                 If m_clsSF200.HasuYokin = ClsSF200.ENM_HASU_YOKIN.HasuYokinYes Then
                     If m_clsSF200.KyuSikyu = ClsSF200.ENM_KYUYO_SIKYU.KyuGen Then
                         '企画単体Ver　端数金額対応済み
-                        lHasuYokin = Kamou_Genzei164 Mod sHasuYokinKin
-                        wkHasu = CkrFunc.CnvCLng(Math.Floor(CkrFunc.CnvCDec(Kamou_Genzei164 / sHasuYokinKin, 0)), 0)
+                        lHasuYokin = lJituSikyu Mod sHasuYokinKin
+                        wkHasu = CkrFunc.CnvCLng(Math.Floor(CkrFunc.CnvCDec(lJituSikyu / sHasuYokinKin, 0)), 0)
                         wkHasu = wkHasu * sHasuYokinKin
                         m_nTbl(171) = lHasuYokin
                         '実支給額
@@ -1512,10 +1512,10 @@ Public Class NenchoKeisan
                     '累計情報　処理追加　0124追加　Start
                     If sDaiRuiNo <> 0 Then
                         If cHasuYokinYn = 2 Then
-                            If Kamou_Genzei164 > 0 Then
+                            If lJituSikyu > 0 Then
                                 If m_clsSF200.HasuYokin = ClsSF200.ENM_HASU_YOKIN.HasuYokinYes Then
                                     If m_clsSF200.KyuSikyu = ClsSF200.ENM_KYUYO_SIKYU.KyuGen Then
-                                        m_nDaiLong(sDaiRuiNo) = m_nDaiLong(sDaiRuiNo) - lWorkItem + lHasuYokin
+                                        m_nDaiLong(sDaiRuiNo) = m_nDaiLong(sDaiRuiNo) - lZenHasuYokin + lHasuYokin
                                     End If
                                 End If
                             End If

@@ -176,18 +176,18 @@ Public Class SyoyoKeisan
         Dim w_strDate As String
         Dim w_intTekiYMD As Integer
         Dim w_intShoriMD As Integer
-        Dim w_int40vbbn1 As Integer
-        Dim w_int40vbbn2 As Integer
-        Dim w_int40scbn1 As Integer
-        Dim w_int40scbn2 As Integer
-        Dim w_int40vbbn3 As Integer
-        Dim w_int40vbbn4 As Integer
-        Dim w_int40scbn3 As Integer
-        Dim w_int40scbn4 As Integer
-        Dim w_int40vbbn5 As Integer
-        Dim w_int40vbbn6 As Integer
-        Dim w_int40scbn5 As Integer
-        Dim w_int40scbn6 As Integer
+        Dim w_intHokenHonBunsi1 As Integer
+        Dim w_intHokenHonBunbo1 As Integer
+        Dim w_intHokenCompBunsi1 As Integer
+        Dim w_intHokenCompBunbo1 As Integer
+        Dim w_intHokenHonBunsi2 As Integer
+        Dim w_intHokenHonBunbo2 As Integer
+        Dim w_intHokenCompBunsi2 As Integer
+        Dim w_intHokenCompBunbo2 As Integer
+        Dim w_intHokenHonBunsi3 As Integer
+        Dim w_intHokenHonBunbo3 As Integer
+        Dim w_intHokenCompBunsi3 As Integer
+        Dim w_intHokenCompBunbo3 As Integer
         Dim w_intRetCode As Integer
 
         ' Today is turned into a yyyyMMdd integer, so it compares directly with the stored payment
@@ -262,36 +262,36 @@ Public Class SyoyoKeisan
                             '---------- 該当レコードを退避	----------
 
                             For Each r As DataRow In KysDb.dtbSF077.Rows
-                                w_int40vbbn1 = CkrFunc.CnvCInt(r("個人負担分一般分子"))
-                                w_int40vbbn2 = CkrFunc.CnvCInt(r("個人負担分一般分母"))
-                                w_int40scbn1 = CkrFunc.CnvCInt(r("会社負担分一般分子"))
-                                w_int40scbn2 = CkrFunc.CnvCInt(r("会社負担分一般分母"))
-                                w_int40vbbn3 = CkrFunc.CnvCInt(r("個人負担分農林水産分子"))
-                                w_int40vbbn4 = CkrFunc.CnvCInt(r("個人負担分農林水産分母"))
-                                w_int40scbn3 = CkrFunc.CnvCInt(r("会社負担分農林水産分子"))
-                                w_int40scbn4 = CkrFunc.CnvCInt(r("会社負担分農林水産分母"))
-                                w_int40vbbn5 = CkrFunc.CnvCInt(r("個人負担分建設業分子"))
-                                w_int40vbbn6 = CkrFunc.CnvCInt(r("個人負担分建設業分母"))
-                                w_int40scbn5 = CkrFunc.CnvCInt(r("会社負担分建設業分子"))
-                                w_int40scbn6 = CkrFunc.CnvCInt(r("会社負担分建設業分母"))
+                                w_intHokenHonBunsi1 = CkrFunc.CnvCInt(r("個人負担分一般分子"))
+                                w_intHokenHonBunbo1 = CkrFunc.CnvCInt(r("個人負担分一般分母"))
+                                w_intHokenCompBunsi1 = CkrFunc.CnvCInt(r("会社負担分一般分子"))
+                                w_intHokenCompBunbo1 = CkrFunc.CnvCInt(r("会社負担分一般分母"))
+                                w_intHokenHonBunsi2 = CkrFunc.CnvCInt(r("個人負担分農林水産分子"))
+                                w_intHokenHonBunbo2 = CkrFunc.CnvCInt(r("個人負担分農林水産分母"))
+                                w_intHokenCompBunsi2 = CkrFunc.CnvCInt(r("会社負担分農林水産分子"))
+                                w_intHokenCompBunbo2 = CkrFunc.CnvCInt(r("会社負担分農林水産分母"))
+                                w_intHokenHonBunsi3 = CkrFunc.CnvCInt(r("個人負担分建設業分子"))
+                                w_intHokenHonBunbo3 = CkrFunc.CnvCInt(r("個人負担分建設業分母"))
+                                w_intHokenCompBunsi3 = CkrFunc.CnvCInt(r("会社負担分建設業分子"))
+                                w_intHokenCompBunbo3 = CkrFunc.CnvCInt(r("会社負担分建設業分母"))
                                 ' Only the first rate row is compared.
                                 Exit For
                             Next
                             ' Any difference between the company rates and the rate table triggers
                             ' UpdateKaisha4. The rates are then reread at E01, so the shared
                             ' fields hold whatever it stored.
-                            If f_intHokenHonBunsi1 <> w_int40vbbn1 OrElse
-                               f_intHokenHonBunbo1 <> w_int40vbbn2 OrElse
-                               f_intHokenCompBunsi1 <> w_int40scbn1 OrElse
-                               f_intHokenCompBunbo1 <> w_int40scbn2 OrElse
-                               f_intHokenHonBunsi2 <> w_int40vbbn3 OrElse
-                               f_intHokenHonBunbo2 <> w_int40vbbn4 OrElse
-                               f_intHokenCompBunsi2 <> w_int40scbn3 OrElse
-                               f_intHokenCompBunbo2 <> w_int40scbn4 OrElse
-                               f_intHokenHonBunsi3 <> w_int40vbbn5 OrElse
-                               f_intHokenHonBunbo3 <> w_int40vbbn6 OrElse
-                               f_intHokenCompBunsi3 <> w_int40scbn5 OrElse
-                               f_intHokenCompBunbo3 <> w_int40scbn6 Then
+                            If f_intHokenHonBunsi1 <> w_intHokenHonBunsi1 OrElse
+                               f_intHokenHonBunbo1 <> w_intHokenHonBunbo1 OrElse
+                               f_intHokenCompBunsi1 <> w_intHokenCompBunsi1 OrElse
+                               f_intHokenCompBunbo1 <> w_intHokenCompBunbo1 OrElse
+                               f_intHokenHonBunsi2 <> w_intHokenHonBunsi2 OrElse
+                               f_intHokenHonBunbo2 <> w_intHokenHonBunbo2 OrElse
+                               f_intHokenCompBunsi2 <> w_intHokenCompBunsi2 OrElse
+                               f_intHokenCompBunbo2 <> w_intHokenCompBunbo2 OrElse
+                               f_intHokenHonBunsi3 <> w_intHokenHonBunsi3 OrElse
+                               f_intHokenHonBunbo3 <> w_intHokenHonBunbo3 OrElse
+                               f_intHokenCompBunsi3 <> w_intHokenCompBunsi3 OrElse
+                               f_intHokenCompBunbo3 <> w_intHokenCompBunbo3 Then
                                 w_intRetCode = KysDb.UpdateKaisha4(f_clsConKyu, f_intCompCode, f_intGMon, 0, 0, 0)
                                 If w_intRetCode = KYS_RTN_ERROR Then    'データベースエラー
                                     Return KYS_RTN_ERROR
@@ -320,32 +320,32 @@ Public Class SyoyoKeisan
                         '---------- 該当レコードを退避	----------
 
                         For Each r As DataRow In KysDb.dtbSF077.Rows
-                            w_int40vbbn1 = CkrFunc.CnvCInt(r("個人負担分一般分子"))
-                            w_int40vbbn2 = CkrFunc.CnvCInt(r("個人負担分一般分母"))
-                            w_int40scbn1 = CkrFunc.CnvCInt(r("会社負担分一般分子"))
-                            w_int40scbn2 = CkrFunc.CnvCInt(r("会社負担分一般分母"))
-                            w_int40vbbn3 = CkrFunc.CnvCInt(r("個人負担分農林水産分子"))
-                            w_int40vbbn4 = CkrFunc.CnvCInt(r("個人負担分農林水産分母"))
-                            w_int40scbn3 = CkrFunc.CnvCInt(r("会社負担分農林水産分子"))
-                            w_int40scbn4 = CkrFunc.CnvCInt(r("会社負担分農林水産分母"))
-                            w_int40vbbn5 = CkrFunc.CnvCInt(r("個人負担分建設業分子"))
-                            w_int40vbbn6 = CkrFunc.CnvCInt(r("個人負担分建設業分母"))
-                            w_int40scbn5 = CkrFunc.CnvCInt(r("会社負担分建設業分子"))
-                            w_int40scbn6 = CkrFunc.CnvCInt(r("会社負担分建設業分母"))
+                            w_intHokenHonBunsi1 = CkrFunc.CnvCInt(r("個人負担分一般分子"))
+                            w_intHokenHonBunbo1 = CkrFunc.CnvCInt(r("個人負担分一般分母"))
+                            w_intHokenCompBunsi1 = CkrFunc.CnvCInt(r("会社負担分一般分子"))
+                            w_intHokenCompBunbo1 = CkrFunc.CnvCInt(r("会社負担分一般分母"))
+                            w_intHokenHonBunsi2 = CkrFunc.CnvCInt(r("個人負担分農林水産分子"))
+                            w_intHokenHonBunbo2 = CkrFunc.CnvCInt(r("個人負担分農林水産分母"))
+                            w_intHokenCompBunsi2 = CkrFunc.CnvCInt(r("会社負担分農林水産分子"))
+                            w_intHokenCompBunbo2 = CkrFunc.CnvCInt(r("会社負担分農林水産分母"))
+                            w_intHokenHonBunsi3 = CkrFunc.CnvCInt(r("個人負担分建設業分子"))
+                            w_intHokenHonBunbo3 = CkrFunc.CnvCInt(r("個人負担分建設業分母"))
+                            w_intHokenCompBunsi3 = CkrFunc.CnvCInt(r("会社負担分建設業分子"))
+                            w_intHokenCompBunbo3 = CkrFunc.CnvCInt(r("会社負担分建設業分母"))
                         Next
                         ' If several rate rows come back, the last row's values are compared.
-                        If f_intHokenHonBunsi1 <> w_int40vbbn1 OrElse
-                           f_intHokenHonBunbo1 <> w_int40vbbn2 OrElse
-                           f_intHokenCompBunsi1 <> w_int40scbn1 OrElse
-                           f_intHokenCompBunbo1 <> w_int40scbn2 OrElse
-                           f_intHokenHonBunsi2 <> w_int40vbbn3 OrElse
-                           f_intHokenHonBunbo2 <> w_int40vbbn4 OrElse
-                           f_intHokenCompBunsi2 <> w_int40scbn3 OrElse
-                           f_intHokenCompBunbo2 <> w_int40scbn4 OrElse
-                           f_intHokenHonBunsi3 <> w_int40vbbn5 OrElse
-                           f_intHokenHonBunbo3 <> w_int40vbbn6 OrElse
-                           f_intHokenCompBunsi3 <> w_int40scbn5 OrElse
-                           f_intHokenCompBunbo3 <> w_int40scbn6 Then
+                        If f_intHokenHonBunsi1 <> w_intHokenHonBunsi1 OrElse
+                           f_intHokenHonBunbo1 <> w_intHokenHonBunbo1 OrElse
+                           f_intHokenCompBunsi1 <> w_intHokenCompBunsi1 OrElse
+                           f_intHokenCompBunbo1 <> w_intHokenCompBunbo1 OrElse
+                           f_intHokenHonBunsi2 <> w_intHokenHonBunsi2 OrElse
+                           f_intHokenHonBunbo2 <> w_intHokenHonBunbo2 OrElse
+                           f_intHokenCompBunsi2 <> w_intHokenCompBunsi2 OrElse
+                           f_intHokenCompBunbo2 <> w_intHokenCompBunbo2 OrElse
+                           f_intHokenHonBunsi3 <> w_intHokenHonBunsi3 OrElse
+                           f_intHokenHonBunbo3 <> w_intHokenHonBunbo3 OrElse
+                           f_intHokenCompBunsi3 <> w_intHokenCompBunsi3 OrElse
+                           f_intHokenCompBunbo3 <> w_intHokenCompBunbo3 Then
                             w_intRetCode = KysDb.UpdateKaisha4(f_clsConKyu, f_intCompCode, f_intGMon, 0, 0, 0)
                             If w_intRetCode = KYS_RTN_ERROR Then    'データベースエラー
                                 Return KYS_RTN_ERROR
@@ -1115,7 +1115,7 @@ E01:
         Dim w_intHokenGet As Integer
         Dim w_intKaigoHoken As Integer     'O-1076対応
         Dim w_intKenpoHoken As Integer     'O-1076対応
-        Dim w_int As Integer               'O-1076対応
+        Dim w_intKenpoGaku As Integer      'O-1076対応
         Dim w_intKikinGaku As Integer      '基金額
 
         '       健康保険料・厚生年金保険料
@@ -1303,7 +1303,7 @@ E01:
                         ' amount is taken back out, so the health item absorbs the rounding.
                         ' Example: health 12,345 plus care 1,972 gives 14,317. That floors to
                         ' 14,310, and 14,310 − 1,972 leaves 12,338 for item 16.
-                        w_int = CkrFunc.CnvCInt(Math.Floor(CkrFunc.CnvCDec(w_intKenpoHoken) / 10) * 10) - w_intKaigoHoken
+                        w_intKenpoGaku = CkrFunc.CnvCInt(Math.Floor(CkrFunc.CnvCDec(w_intKenpoHoken) / 10) * 10) - w_intKaigoHoken
 
                     End If
             End Select
@@ -1316,11 +1316,11 @@ E01:
                 End If
             End If
 
-            ' Item 16 gets the rounded remainder w_int, not the raw health premium. w_int stays 0
-            ' unless the health calculation above ran.
+            ' Item 16 gets the rounded remainder w_intKenpoGaku, not the raw health premium.
+            ' w_intKenpoGaku stays 0 unless the health calculation above ran.
             If m_clsSF200.SyoyoKenpo = ClsSF200.ENM_SYOYO_KENPO.SyoyoKenpoYes Then
                 If KenpoMon >= 1 AndAlso f_intSyoyoHokenbunbo <> 0 Then            '残額が１以上の時
-                    TableSet(16, w_int)
+                    TableSet(16, w_intKenpoGaku)
                 End If
             End If
 
@@ -1533,7 +1533,7 @@ E01:
         Dim strFieldName2 As String
         Dim w_intRitu As Integer
         Dim w_intSyoyoZei As Decimal
-        Dim w_int As Integer
+        Dim w_intSyoyoRitu As Integer
 
         ' 計算方法　用テキスト項目　0～49
         ' 給与課税対象額　用テキスト項目　0～49
@@ -1560,7 +1560,7 @@ E01:
                 ' and anything larger uses column 7.
                 If w_intFuyoNin <= 6 Then
                     strFieldName = String.Format("給与課税対象額{0}", w_intFuyoNin)
-                    w_int = 0
+                    w_intSyoyoRitu = 0
 
                     For Each Dr As DataRow In dtbSF065.Rows
                         w_intWorkKin2 = CkrFunc.CnvCInt(Dr(strFieldName), 0)
@@ -1571,21 +1571,21 @@ E01:
                         If w_intWorkKin < w_intWorkKin2 Then
                             Exit For
                         End If
-                        w_int = CkrFunc.CnvCInt(Dr("甲欄賞与税率"))
+                        w_intSyoyoRitu = CkrFunc.CnvCInt(Dr("甲欄賞与税率"))
                     Next
                 Else
-                    w_int = 0
+                    w_intSyoyoRitu = 0
                     For Each Dr As DataRow In dtbSF065.Rows
                         w_intWorkKin2 = CkrFunc.CnvCInt(Dr("給与課税対象額7"))
                         If w_intWorkKin < w_intWorkKin2 Then
                             Exit For
                         End If
-                        w_int = CkrFunc.CnvCInt(Dr("甲欄賞与税率"))
+                        w_intSyoyoRitu = CkrFunc.CnvCInt(Dr("甲欄賞与税率"))
                     Next
                 End If
                 ' Rates are integers in units of 1/100000 (KYS_SYOUYO), and the result is floored.
                 ' Example: 300,000 × 2,042 / 100,000 = 6,126.
-                w_intSyoyoZei = CkrFunc.CnvCDec(m_nTbl(20)) * CkrFunc.CnvCDec(w_int) / CkrFunc.CnvCDec(KYS_SYOUYO)
+                w_intSyoyoZei = CkrFunc.CnvCDec(m_nTbl(20)) * CkrFunc.CnvCDec(w_intSyoyoRitu) / CkrFunc.CnvCDec(KYS_SYOUYO)
                 intSyotoku = CkrFunc.CnvCInt(Math.Floor(w_intSyoyoZei), 0)
 
             Case ClsSF200.ENM_ZEIKEISAN.ZeiOtu
@@ -1593,7 +1593,7 @@ E01:
                 '（　◆　２－７　所得税の計算（乙欄の場合）を行う。
                 '           (賞与より所得税の額を求める)
                 w_intWorkKin = m_nTbl(45) \ 1000     '課税対象額（算出）１／１０００を返す
-                w_int = 0
+                w_intSyoyoRitu = 0
                 For Each Dr As DataRow In dtbSF066.Rows
                     ' SF066 holds up to 20 threshold/rate pairs in one row, and RecordGet loads
                     ' one ID. The same rule applies: the last pair whose threshold is not above
@@ -1605,10 +1605,10 @@ E01:
                         If w_intWorkKin < w_intWorkKin2 Then
                             Exit For
                         End If
-                        w_int = CkrFunc.CnvCInt(Dr(strFieldName2))
+                        w_intSyoyoRitu = CkrFunc.CnvCInt(Dr(strFieldName2))
                     Next
                 Next
-                w_intSyoyoZei = CkrFunc.CnvCDec(m_nTbl(20)) * CkrFunc.CnvCDec(w_int) / CkrFunc.CnvCDec(KYS_SYOUYO)
+                w_intSyoyoZei = CkrFunc.CnvCDec(m_nTbl(20)) * CkrFunc.CnvCDec(w_intSyoyoRitu) / CkrFunc.CnvCDec(KYS_SYOUYO)
                 intSyotoku = CkrFunc.CnvCInt(Math.Floor(w_intSyoyoZei), 0)
 
             ' ZeiRituGaku is a rate on item 20 with the same 1/100000 scale. Under ZeiKotei it is
