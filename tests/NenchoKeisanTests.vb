@@ -1,8 +1,8 @@
 Imports WELDELIX
 
 ''' <summary>
-''' J4: the year-end adjustment of company 1 (tables and employees at 処理月数 20), with the
-''' salary month 12 and the bonus month 14.
+''' The year-end adjustment of company 1 (tables and employees at 処理月数 20), with the salary month 12
+''' and the bonus month 14.
 ''' </summary>
 Public Class NenchoKeisanTests
 

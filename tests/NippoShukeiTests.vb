@@ -1,8 +1,8 @@
 Imports WELDELIX
 
 ''' <summary>
-''' J1: the daily report totals for company 1 in processing month 3, which is the salary month, so
-''' the 処理月数 0 rows get the same figures.
+''' The daily report totals for company 1 in processing month 3, which is the salary month, so the
+''' 処理月数 0 rows get the same figures.
 ''' </summary>
 Public Class NippoShukeiTests
 

@@ -1,9 +1,9 @@
 Imports WELDELIX
 
 ''' <summary>
-''' J2 and J3: the bonus of company 1 in processing month 14 (the bonus month, paid 2025-12-10, so
-''' the rate refresh is skipped unless a test moves the date), with the 甲欄 lookup amount in item
-''' 179.
+''' The bonus and the employment-insurance rate refresh of company 1 in processing month 14 (the
+''' bonus month, paid 2025-12-10, so the rate refresh is skipped unless a test moves the date), with
+''' the 甲欄 lookup amount in item 179.
 ''' </summary>
 Public Class SyoyoKeisanTests
 
