@@ -120,7 +120,7 @@ Public Class NippoShukei
                 f_bGenzai = False
             End If
 
-            '会社情報ファイルSF030の取得 
+            '会社情報ファイルSF010の取得 
             '※当モジュールで使用する項目はなし　※呼び出し先で必要なら使用すること
             If KysDb.GetKaishaInfo(f_clsConKyu, f_intCompCode, f_intGMon) <> KYS_RTN_NORMAL Then
                 CKRBASELIBRARY.CkrMessage.ShowInfomation("会社情報ファイルが登録されていません。")
